@@ -1,0 +1,473 @@
+Option Strict Off
+Option Explicit On
+Friend Class SSI_Simple
+	Inherits System.Windows.Forms.Form
+	'**********************************************
+	'*  SSI_MultiEncoder Software Example
+	'*
+	'*  This example demonstrates access to two SSI
+	'*  absolute encoders using the SSI510.dll
+	'*
+	'*  Contents:    VB6 example form
+	'*
+	'**********************************************
+	
+	Private Declare Function GetTickCount Lib "kernel32" (  ) As Integer
+	
+	' Status flags
+	
+	Private m_Init As Boolean
+	Private m_PresentOld2 As Boolean
+	Private m_PresentOld1 As Boolean
+	Private m_Present2 As Boolean
+	Private m_Present1 As Boolean
+	Private m_UpdateRunning As Boolean
+	Private m_GotValueEncoder2 As Boolean
+	Private m_GotValueEncoder1 As Boolean
+	Private m_ResolutionEncoder2 As Hardware.SSIBits
+	Private m_ResolutionEncoder1 As Hardware.SSIBits
+	Private m_ActualValueEncoder2 As Hardware.SSIValue
+	Private m_ActualValueEncoder1 As Hardware.SSIValue
+	''' <summary>
+	''' Each buffer holds 8192 values and is handed to the driver through its first element.
+	''' </summary>
+	Private m_Encoder2Values(8191) As Hardware.SSIValue
+	Private m_Encoder1Values(8191) As Hardware.SSIValue
+	
+	Private Sub ButtonClose_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ButtonClose.Click
+		End
+	End Sub
+
+	' Configure encoder if not detected previously
+	Private Sub ButtonConfig_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ButtonConfig.Click
+		Dim Status_Renamed As Byte
+		Dim Error_Renamed As Byte
+		
+		If m_Init Then
+			
+			Error_Renamed = Hardware.SSIConfEncoder(0)
+			If Error_Renamed <> 0 Then
+				ShowError(Error_Renamed)
+			End If
+			
+			' Clearing the flags before the status reads below means a failed read leaves that
+			' encoder treated as previously absent.
+			m_PresentOld1 = False
+			m_PresentOld2 = False
+			m_Present1 = False
+			m_Present2 = False
+			
+			' Get initial status
+			Error_Renamed = Hardware.SSIGetStatus(1, Status_Renamed)
+			If Error_Renamed <> 0 Then
+				ShowError(Error_Renamed)
+			Else
+				' The stored old flag is the inverse of what is seen now, so the first
+				' UpdateDialog always sees a change: a present encoder takes the new-connection
+				' path and is configured, and an absent one takes the removal path and shows "No
+				' encoder!".
+				If (Status_Renamed And 1) <> 0 Then
+					m_PresentOld1 = False
+				Else
+					m_PresentOld1 = True
+				End If
+			End If
+			
+			Error_Renamed = Hardware.SSIGetStatus(2, Status_Renamed)
+			If Error_Renamed <> 0 Then
+				ShowError(Error_Renamed)
+			Else
+				If (Status_Renamed And 1) <> 0 Then
+					m_PresentOld2 = False
+				Else
+					m_PresentOld2 = True
+				End If
+			End If
+			
+			Error_Renamed = Hardware.SSIStart(3)
+			' Code 11 ("Device always running!") only means the reading was already started, so it
+			' is not reported.
+			If Error_Renamed <> 0 And Error_Renamed <> 11 Then
+				ShowError(Error_Renamed)
+			End If
+			
+			UpdateDialog()
+		End If
+	End Sub
+	
+	''' <summary>
+	''' Busy-waits on the UI thread and pumps no messages, so the form and Timer1 are frozen for the
+	''' whole wait.
+	''' </summary>
+	Private Sub Wait(ByRef Milliseconds As Integer)
+		Dim Now As Integer
+		Dim T As Integer
+		
+		Now = GetTickCount()
+		Do 
+			T = GetTickCount()
+		Loop While T - Now < Milliseconds
+	End Sub
+	
+	''' <summary>
+	''' Codes with no case here (0, 15 and anything above 20) show nothing.
+	''' </summary>
+	Private Sub ShowError(ByRef Error_Renamed As Byte)
+		Dim z As Object
+		
+		Select Case Error_Renamed
+			Case 1
+				z = MsgBox("Driver already open!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+			Case 2
+				z = MsgBox("Driver not open!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+			Case 3
+				z = MsgBox("No SSI-card found!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+			Case 4
+				z = MsgBox("Wrong address!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+			Case 5
+				z = MsgBox("Missing Value!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+			Case 6
+				z = MsgBox("Wrong mode!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+			Case 7
+				z = MsgBox("Driver not found!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+			Case 8
+				z = MsgBox("Internal error!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+			Case 9
+				z = MsgBox("Function disabled!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+			Case 10
+				z = MsgBox("Wrong value!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+			Case 11
+				z = MsgBox("Device always running!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+			Case 12
+				z = MsgBox("Device not running!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+			Case 13
+				z = MsgBox("Encoder not present!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+			Case 14
+				z = MsgBox("Function not supported for this type of encoder!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+			Case 16
+				z = MsgBox("Too many encoders used for this function!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+			Case 17
+				z = MsgBox("Function terminates with timeout!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+			Case 18
+				z = MsgBox("Function failed!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+			Case 19
+				z = MsgBox("Function impossible!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+			Case 20
+				z = MsgBox("Value not possible!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+		End Select
+	End Sub
+	
+	' Read absolute values from card/encoders
+	' and show it on the form
+	' called every 200 msec
+	Private Sub UpdateDialog()
+		Dim Entries As Integer
+		Dim Status_Renamed As Byte
+		Dim Error_Renamed As Byte
+		Dim z As String
+		Dim Encoder As Short
+		
+		' MsgBox runs its own message loop, so Timer1 keeps ticking while an error box is open;
+		' this flag makes those nested ticks return at once instead of re-reading the encoders and
+		' stacking more boxes.
+		If Not m_UpdateRunning Then
+			
+			m_UpdateRunning = True
+			
+			If m_Init Then
+				
+				' Get encoder status
+				
+				Error_Renamed = Hardware.SSIGetStatus(1, Status_Renamed)
+				If Error_Renamed <> 0 Then
+					ShowError(Error_Renamed)
+				Else
+					If (Status_Renamed And 1) <> 0 Then
+						m_Present1 = True
+					Else
+						m_Present1 = False
+					End If
+					
+					' Encoder now connected?
+					If m_Present1 And Not m_PresentOld1 Then
+						
+						EditMt1.Text = "No value"
+						EditSt1.Text = "Config trigger"
+						
+						m_GotValueEncoder1 = False
+						
+						
+						Error_Renamed = Hardware.SSIGetEncoderType(1, Encoder)
+						' Code 15 still goes on to auto-configuration; ShowError has no text for
+						' 15, so it would show nothing anyway.
+						If Error_Renamed <> 0 And Error_Renamed <> 15 Then
+							ShowError(Error_Renamed)
+						Else
+							' Configure parameters and reset if
+							' connection flag changed
+							Error_Renamed = Hardware.SSIAutoConf(1)
+							If Error_Renamed <> 0 Then
+								ShowError(Error_Renamed)
+							End If
+							
+							' Give extra time to find new connection parameters
+							' in case of MTX extender is used
+							Wait(200)
+							
+							Error_Renamed = Hardware.SSIGetResolution(1, m_ResolutionEncoder1)
+							If Error_Renamed <> 0 Then
+								ShowError(Error_Renamed)
+							End If
+							
+							Error_Renamed = Hardware.SSIStart(1)
+							If Error_Renamed <> 0 And Error_Renamed <> 11 Then
+								ShowError(Error_Renamed)
+							End If
+						End If
+					End If
+					
+					If m_Present1 Then
+						' Connected, get values
+						Error_Renamed = Hardware.SSIGetSSIValues(1, m_Encoder1Values(0), 8192, Entries)
+						If Error_Renamed <> 0 Then
+							ShowError(Error_Renamed)
+						Else
+							If Entries > 0 Then
+								
+								m_ActualValueEncoder1.MT = m_Encoder1Values(Entries - 1).MT
+								m_ActualValueEncoder1.ST = m_Encoder1Values(Entries - 1).ST
+								
+								m_GotValueEncoder1 = True
+								
+								' A multi-turn resolution of 0 leaves no multi-turn part, so the
+								' MT box is blanked rather than showing 0.
+								If m_ResolutionEncoder1.MT = 0 Then
+									EditMt1.Text = ""
+								Else
+									z = Str(m_ActualValueEncoder1.MT)
+									EditMt1.Text = z
+								End If
+								
+								z = Str(m_ActualValueEncoder1.ST)
+								EditSt1.Text = z
+							End If
+						End If
+					Else
+						' Not connected
+						If Not m_Present1 And m_PresentOld1 Then
+							
+							Error_Renamed = Hardware.SSIStop(1)
+							If Error_Renamed <> 0 Then
+								ShowError(Error_Renamed)
+							End If
+							
+							Error_Renamed = Hardware.SSISetEncoderType(1, 0)
+							If Error_Renamed <> 0 Then
+								ShowError(Error_Renamed)
+							End If
+							
+							EditMt1.Text = "No"
+							EditSt1.Text = "encoder!"
+						End If
+					End If ' check connections
+				End If ' Check status
+				
+				' If the status read failed, m_Present1 still holds its last value, so no connect
+				' or removal is seen on that tick.
+				m_PresentOld1 = m_Present1
+				
+				
+				' Get encoder status
+				
+				Error_Renamed = Hardware.SSIGetStatus(2, Status_Renamed)
+				If Error_Renamed <> 0 Then
+					ShowError(Error_Renamed)
+				Else
+					If (Status_Renamed And 1) <> 0 Then
+						m_Present2 = True
+					Else
+						m_Present2 = False
+					End If
+					
+					' Encoder now connected?
+					If m_Present2 And Not m_PresentOld2 Then
+						
+						EditMt2.Text = "No value"
+						EditSt2.Text = "Config trigger"
+						
+						m_GotValueEncoder2 = False
+						
+						
+						Error_Renamed = Hardware.SSIGetEncoderType(2, Encoder)
+						If Error_Renamed <> 0 And Error_Renamed <> 15 Then
+							ShowError(Error_Renamed)
+						Else
+							' Configure parameters and reset if
+							' connection flag changed
+							Error_Renamed = Hardware.SSIAutoConf(2)
+							If Error_Renamed <> 0 Then
+								ShowError(Error_Renamed)
+							End If
+							
+							' Give extra time to find new connection parameters
+							' in case of MTX extender is used
+							Wait(200)
+							
+							Error_Renamed = Hardware.SSIGetResolution(2, m_ResolutionEncoder2)
+							If Error_Renamed <> 0 Then
+								ShowError(Error_Renamed)
+							End If
+							
+							Error_Renamed = Hardware.SSIStart(2)
+							If Error_Renamed <> 0 And Error_Renamed <> 11 Then
+								ShowError(Error_Renamed)
+							End If
+						End If
+					End If
+					
+					If m_Present2 Then
+						' Connected, get values
+						Error_Renamed = Hardware.SSIGetSSIValues(2, m_Encoder2Values(0), 8192, Entries)
+						If Error_Renamed <> 0 Then
+							ShowError(Error_Renamed)
+						Else
+							If Entries > 0 Then
+								
+								m_ActualValueEncoder2.MT = m_Encoder2Values(Entries - 1).MT
+								m_ActualValueEncoder2.ST = m_Encoder2Values(Entries - 1).ST
+								
+								m_GotValueEncoder2 = True
+								
+								If m_ResolutionEncoder2.MT = 0 Then
+									EditMt2.Text = ""
+								Else
+									z = Str(m_ActualValueEncoder2.MT)
+									EditMt2.Text = z
+								End If
+								
+								z = Str(m_ActualValueEncoder2.ST)
+								EditSt2.Text = z
+							End If
+						End If
+					Else
+						' Not connected
+						If Not m_Present2 And m_PresentOld2 Then
+							
+							Error_Renamed = Hardware.SSIStop(2)
+							If Error_Renamed <> 0 Then
+								ShowError(Error_Renamed)
+							End If
+							
+							Error_Renamed = Hardware.SSISetEncoderType(2, 0)
+							If Error_Renamed <> 0 Then
+								ShowError(Error_Renamed)
+							End If
+							
+							EditMt2.Text = "No"
+							EditSt2.Text = "encoder!"
+						End If
+					End If ' check connections
+				End If ' Check status
+				
+				m_PresentOld2 = m_Present2
+			Else
+				
+				EditMt1.Text = "Init"
+				EditMt2.Text = "Init"
+				EditSt1.Text = "failed!"
+				EditSt2.Text = "failed!"
+				ButtonConfig.Enabled = False
+			End If
+			
+			m_UpdateRunning = False
+		End If
+	End Sub
+	
+	Private Sub SSI_Simple_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+		Dim Error_Renamed As Byte
+		Dim Status_Renamed As Byte
+		
+		' Clear all flags
+		m_GotValueEncoder1 = False
+		m_GotValueEncoder2 = False
+		
+		m_PresentOld1 = False
+		m_PresentOld2 = False
+		m_Present1 = False
+		m_Present2 = False
+		m_ResolutionEncoder1.MT = 0
+		m_ResolutionEncoder1.ST = 0
+		m_ResolutionEncoder2.MT = 0
+		m_ResolutionEncoder2.ST = 0
+		
+		m_UpdateRunning = False
+		
+		' Init SSI-card
+		
+		Error_Renamed = Hardware.SSIInit()
+		' Set before the check and cleared on failure; with m_Init False, UpdateDialog shows "Init
+		' failed!" and disables ButtonConfig.
+		m_Init = True
+		
+		If Error_Renamed <> 0 Then
+			ShowError(Error_Renamed)
+			m_Init = False
+		Else
+			
+			' Get initial status - encoder 1
+			Error_Renamed = Hardware.SSIGetStatus(1, Status_Renamed)
+			If Error_Renamed <> 0 Then
+				ShowError(Error_Renamed)
+			Else
+				' Same inversion as in ButtonConfig_Click, so the first update configures each
+				' present encoder or marks each absent one.
+				If (Status_Renamed And 1) <> 0 Then
+					m_PresentOld1 = False
+				Else
+					m_PresentOld1 = True
+				End If
+			End If
+			
+			' encoder 2
+			Error_Renamed = Hardware.SSIGetStatus(2, Status_Renamed)
+			If Error_Renamed <> 0 Then
+				ShowError(Error_Renamed)
+			Else
+				If (Status_Renamed And 1) <> 0 Then
+					m_PresentOld2 = False
+				Else
+					m_PresentOld2 = True
+				End If
+			End If
+			
+			' Start multi-encoder thread
+			Error_Renamed = Hardware.SSIStart(3)
+			If Error_Renamed <> 0 And Error_Renamed <> 11 Then
+				ShowError(Error_Renamed)
+			End If
+		End If
+		
+		' Start timer
+		Timer1.Enabled = True
+		UpdateDialog()
+	End Sub
+	
+	Private Sub SSI_Simple_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+		Dim Error_Renamed As Byte
+		
+		Timer1.Enabled = False
+		
+		If m_Init Then
+			
+			' Return codes are ignored here, because the form is already closing and a message box
+			' would have nothing left to report to.
+			Error_Renamed = Hardware.SSIStop(3)
+			
+			Error_Renamed = Hardware.SSIDeInit()
+		End If
+	End Sub
+	
+	Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
+		UpdateDialog()
+	End Sub
+End Class
