@@ -110,7 +110,7 @@ Friend Class SSI_Simple
 	End Sub
 	
 	''' <summary>
-	''' Codes with no case here (0, 15 and anything above 20) show nothing.
+	''' Codes with no case here (0 and anything above 20) show nothing.
 	''' </summary>
 	Private Sub ShowError(ByRef Error_Renamed As Byte)
 		Dim z As Object
@@ -144,6 +144,8 @@ Friend Class SSI_Simple
 				z = MsgBox("Encoder not present!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
 			Case 14
 				z = MsgBox("Function not supported for this type of encoder!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+			Case 15
+				z = MsgBox("No encoder!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
 			Case 16
 				z = MsgBox("Too many encoders used for this function!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
 			Case 17
@@ -198,8 +200,7 @@ Friend Class SSI_Simple
 						
 						
 						Error_Renamed = Hardware.SSIGetEncoderType(1, Encoder)
-						' Code 15 still goes on to auto-configuration; ShowError has no text for
-						' 15, so it would show nothing anyway.
+						' Code 15 (no encoder type set yet) still goes on to auto-configuration.
 						If Error_Renamed <> 0 And Error_Renamed <> 15 Then
 							ShowError(Error_Renamed)
 						Else
