@@ -230,7 +230,7 @@ Module Hardware
 	
 	Public Declare Function SSIDeInit Lib "ERMA_SSI.DLL" Alias "_SSIDeInit@0" () As Byte
 	
-	Public Declare Function SSISetLanguage Lib "ERMA_SSI.DLL" Alias "_SSISetLanguage@4" () As Byte
+	Public Declare Function SSISetLanguage Lib "ERMA_SSI.DLL" Alias "_SSISetLanguage@4" (ByVal Language As Byte) As Byte
 	
 	' SSI encoder functions
 	Public Declare Function SSIConfEncoder Lib "ERMA_SSI.DLL" Alias "_SSIConfEncoder@4" (ByVal Flags As Short) As Byte

@@ -35,7 +35,7 @@ Friend Class SSI_Simple
 	Private m_Encoder1Values(8191) As Hardware.SSIValue
 	
 	Private Sub ButtonClose_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ButtonClose.Click
-		End
+		Me.Close()
 	End Sub
 
 	' Configure encoder if not detected previously
