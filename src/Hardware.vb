@@ -275,9 +275,9 @@ Module Hardware
 	
 	Public Declare Function SSIGetSSIValues Lib "ERMA_SSI.DLL" Alias "_SSIGetSSIValues@16" (ByVal EncoderNr As Short, ByRef buffer As SSIValue, ByVal buffersize As Integer, ByRef n As Integer) As Byte
 	
-	Public Declare Function SSIGetConversion Lib "ERMA_SSI.DLL" Alias "_SSIGetConversion@8" (ByVal EncoderNr As Short, ByRef Conversion_Renamed As Byte) As Byte
+	Public Declare Function SSIGetConversion Lib "ERMA_SSI.DLL" Alias "_SSIGetConversion@8" (ByVal EncoderNr As Short, ByRef Conversion As Byte) As Byte
 	
-	Public Declare Function SSISetConversion Lib "ERMA_SSI.DLL" Alias "_SSISetConversion@8" (ByVal EncoderNr As Short, ByVal Conversion_Renamed As Byte) As Byte
+	Public Declare Function SSISetConversion Lib "ERMA_SSI.DLL" Alias "_SSISetConversion@8" (ByVal EncoderNr As Short, ByVal Conversion As Byte) As Byte
 	
 	Public Declare Function SSIGetMasterSlave Lib "ERMA_SSI.DLL" Alias "_SSIGetMasterSlave@8" (ByVal EncoderNr As Short, ByRef Mode As Byte) As Byte
 	

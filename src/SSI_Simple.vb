@@ -40,14 +40,14 @@ Friend Class SSI_Simple
 
 	' Configure encoder if not detected previously
 	Private Sub ButtonConfig_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ButtonConfig.Click
-		Dim Status_Renamed As Byte
-		Dim Error_Renamed As Byte
+		Dim Status As Byte
+		Dim ErrorCode As Byte
 		
 		If m_Init Then
 			
-			Error_Renamed = Hardware.SSIConfEncoder(0)
-			If Error_Renamed <> 0 Then
-				ShowError(Error_Renamed)
+			ErrorCode = Hardware.SSIConfEncoder(0)
+			If ErrorCode <> 0 Then
+				ShowError(ErrorCode)
 			End If
 			
 			' Clearing the flags before the status reads below means a failed read leaves that
@@ -58,37 +58,37 @@ Friend Class SSI_Simple
 			m_Present2 = False
 			
 			' Get initial status
-			Error_Renamed = Hardware.SSIGetStatus(1, Status_Renamed)
-			If Error_Renamed <> 0 Then
-				ShowError(Error_Renamed)
+			ErrorCode = Hardware.SSIGetStatus(1, Status)
+			If ErrorCode <> 0 Then
+				ShowError(ErrorCode)
 			Else
 				' The stored old flag is the inverse of what is seen now, so the first
 				' UpdateDialog always sees a change: a present encoder takes the new-connection
 				' path and is configured, and an absent one takes the removal path and shows "No
 				' encoder!".
-				If (Status_Renamed And 1) <> 0 Then
+				If (Status And 1) <> 0 Then
 					m_PresentOld1 = False
 				Else
 					m_PresentOld1 = True
 				End If
 			End If
 			
-			Error_Renamed = Hardware.SSIGetStatus(2, Status_Renamed)
-			If Error_Renamed <> 0 Then
-				ShowError(Error_Renamed)
+			ErrorCode = Hardware.SSIGetStatus(2, Status)
+			If ErrorCode <> 0 Then
+				ShowError(ErrorCode)
 			Else
-				If (Status_Renamed And 1) <> 0 Then
+				If (Status And 1) <> 0 Then
 					m_PresentOld2 = False
 				Else
 					m_PresentOld2 = True
 				End If
 			End If
 			
-			Error_Renamed = Hardware.SSIStart(3)
+			ErrorCode = Hardware.SSIStart(3)
 			' Code 11 ("Device always running!") only means the reading was already started, so it
 			' is not reported.
-			If Error_Renamed <> 0 And Error_Renamed <> 11 Then
-				ShowError(Error_Renamed)
+			If ErrorCode <> 0 And ErrorCode <> 11 Then
+				ShowError(ErrorCode)
 			End If
 			
 			UpdateDialog()
@@ -112,10 +112,10 @@ Friend Class SSI_Simple
 	''' <summary>
 	''' Codes with no case here (0 and anything above 20) show nothing.
 	''' </summary>
-	Private Sub ShowError(ByRef Error_Renamed As Byte)
+	Private Sub ShowError(ByRef ErrorCode As Byte)
 		Dim z As Object
 		
-		Select Case Error_Renamed
+		Select Case ErrorCode
 			Case 1
 				z = MsgBox("Driver already open!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
 			Case 2
@@ -164,10 +164,10 @@ Friend Class SSI_Simple
 	' called every 200 msec
 	Private Sub UpdateDialog()
 		Dim Entries As Integer
-		Dim Status_Renamed As Byte
-		Dim Error_Renamed As Byte
+		Dim Status As Byte
+		Dim ErrorCode As Byte
 		Dim z As String
-		Dim Encoder As Short
+		Dim EncoderType As Short
 		
 		' MsgBox runs its own message loop, so Timer1 keeps ticking while an error box is open;
 		' this flag makes those nested ticks return at once instead of re-reading the encoders and
@@ -180,11 +180,11 @@ Friend Class SSI_Simple
 				
 				' Get encoder status
 				
-				Error_Renamed = Hardware.SSIGetStatus(1, Status_Renamed)
-				If Error_Renamed <> 0 Then
-					ShowError(Error_Renamed)
+				ErrorCode = Hardware.SSIGetStatus(1, Status)
+				If ErrorCode <> 0 Then
+					ShowError(ErrorCode)
 				Else
-					If (Status_Renamed And 1) <> 0 Then
+					If (Status And 1) <> 0 Then
 						m_Present1 = True
 					Else
 						m_Present1 = False
@@ -199,39 +199,39 @@ Friend Class SSI_Simple
 						m_GotValueEncoder1 = False
 						
 						
-						Error_Renamed = Hardware.SSIGetEncoderType(1, Encoder)
+						ErrorCode = Hardware.SSIGetEncoderType(1, EncoderType)
 						' Code 15 (no encoder type set yet) still goes on to auto-configuration.
-						If Error_Renamed <> 0 And Error_Renamed <> 15 Then
-							ShowError(Error_Renamed)
+						If ErrorCode <> 0 And ErrorCode <> 15 Then
+							ShowError(ErrorCode)
 						Else
 							' Configure parameters and reset if
 							' connection flag changed
-							Error_Renamed = Hardware.SSIAutoConf(1)
-							If Error_Renamed <> 0 Then
-								ShowError(Error_Renamed)
+							ErrorCode = Hardware.SSIAutoConf(1)
+							If ErrorCode <> 0 Then
+								ShowError(ErrorCode)
 							End If
 							
 							' Give extra time to find new connection parameters
 							' in case of MTX extender is used
 							Wait(200)
 							
-							Error_Renamed = Hardware.SSIGetResolution(1, m_ResolutionEncoder1)
-							If Error_Renamed <> 0 Then
-								ShowError(Error_Renamed)
+							ErrorCode = Hardware.SSIGetResolution(1, m_ResolutionEncoder1)
+							If ErrorCode <> 0 Then
+								ShowError(ErrorCode)
 							End If
 							
-							Error_Renamed = Hardware.SSIStart(1)
-							If Error_Renamed <> 0 And Error_Renamed <> 11 Then
-								ShowError(Error_Renamed)
+							ErrorCode = Hardware.SSIStart(1)
+							If ErrorCode <> 0 And ErrorCode <> 11 Then
+								ShowError(ErrorCode)
 							End If
 						End If
 					End If
 					
 					If m_Present1 Then
 						' Connected, get values
-						Error_Renamed = Hardware.SSIGetSSIValues(1, m_Encoder1Values(0), 8192, Entries)
-						If Error_Renamed <> 0 Then
-							ShowError(Error_Renamed)
+						ErrorCode = Hardware.SSIGetSSIValues(1, m_Encoder1Values(0), 8192, Entries)
+						If ErrorCode <> 0 Then
+							ShowError(ErrorCode)
 						Else
 							If Entries > 0 Then
 								
@@ -257,14 +257,14 @@ Friend Class SSI_Simple
 						' Not connected
 						If Not m_Present1 And m_PresentOld1 Then
 							
-							Error_Renamed = Hardware.SSIStop(1)
-							If Error_Renamed <> 0 Then
-								ShowError(Error_Renamed)
+							ErrorCode = Hardware.SSIStop(1)
+							If ErrorCode <> 0 Then
+								ShowError(ErrorCode)
 							End If
 							
-							Error_Renamed = Hardware.SSISetEncoderType(1, 0)
-							If Error_Renamed <> 0 Then
-								ShowError(Error_Renamed)
+							ErrorCode = Hardware.SSISetEncoderType(1, 0)
+							If ErrorCode <> 0 Then
+								ShowError(ErrorCode)
 							End If
 							
 							EditMt1.Text = "No"
@@ -280,11 +280,11 @@ Friend Class SSI_Simple
 				
 				' Get encoder status
 				
-				Error_Renamed = Hardware.SSIGetStatus(2, Status_Renamed)
-				If Error_Renamed <> 0 Then
-					ShowError(Error_Renamed)
+				ErrorCode = Hardware.SSIGetStatus(2, Status)
+				If ErrorCode <> 0 Then
+					ShowError(ErrorCode)
 				Else
-					If (Status_Renamed And 1) <> 0 Then
+					If (Status And 1) <> 0 Then
 						m_Present2 = True
 					Else
 						m_Present2 = False
@@ -299,38 +299,38 @@ Friend Class SSI_Simple
 						m_GotValueEncoder2 = False
 						
 						
-						Error_Renamed = Hardware.SSIGetEncoderType(2, Encoder)
-						If Error_Renamed <> 0 And Error_Renamed <> 15 Then
-							ShowError(Error_Renamed)
+						ErrorCode = Hardware.SSIGetEncoderType(2, EncoderType)
+						If ErrorCode <> 0 And ErrorCode <> 15 Then
+							ShowError(ErrorCode)
 						Else
 							' Configure parameters and reset if
 							' connection flag changed
-							Error_Renamed = Hardware.SSIAutoConf(2)
-							If Error_Renamed <> 0 Then
-								ShowError(Error_Renamed)
+							ErrorCode = Hardware.SSIAutoConf(2)
+							If ErrorCode <> 0 Then
+								ShowError(ErrorCode)
 							End If
 							
 							' Give extra time to find new connection parameters
 							' in case of MTX extender is used
 							Wait(200)
 							
-							Error_Renamed = Hardware.SSIGetResolution(2, m_ResolutionEncoder2)
-							If Error_Renamed <> 0 Then
-								ShowError(Error_Renamed)
+							ErrorCode = Hardware.SSIGetResolution(2, m_ResolutionEncoder2)
+							If ErrorCode <> 0 Then
+								ShowError(ErrorCode)
 							End If
 							
-							Error_Renamed = Hardware.SSIStart(2)
-							If Error_Renamed <> 0 And Error_Renamed <> 11 Then
-								ShowError(Error_Renamed)
+							ErrorCode = Hardware.SSIStart(2)
+							If ErrorCode <> 0 And ErrorCode <> 11 Then
+								ShowError(ErrorCode)
 							End If
 						End If
 					End If
 					
 					If m_Present2 Then
 						' Connected, get values
-						Error_Renamed = Hardware.SSIGetSSIValues(2, m_Encoder2Values(0), 8192, Entries)
-						If Error_Renamed <> 0 Then
-							ShowError(Error_Renamed)
+						ErrorCode = Hardware.SSIGetSSIValues(2, m_Encoder2Values(0), 8192, Entries)
+						If ErrorCode <> 0 Then
+							ShowError(ErrorCode)
 						Else
 							If Entries > 0 Then
 								
@@ -354,14 +354,14 @@ Friend Class SSI_Simple
 						' Not connected
 						If Not m_Present2 And m_PresentOld2 Then
 							
-							Error_Renamed = Hardware.SSIStop(2)
-							If Error_Renamed <> 0 Then
-								ShowError(Error_Renamed)
+							ErrorCode = Hardware.SSIStop(2)
+							If ErrorCode <> 0 Then
+								ShowError(ErrorCode)
 							End If
 							
-							Error_Renamed = Hardware.SSISetEncoderType(2, 0)
-							If Error_Renamed <> 0 Then
-								ShowError(Error_Renamed)
+							ErrorCode = Hardware.SSISetEncoderType(2, 0)
+							If ErrorCode <> 0 Then
+								ShowError(ErrorCode)
 							End If
 							
 							EditMt2.Text = "No"
@@ -385,8 +385,8 @@ Friend Class SSI_Simple
 	End Sub
 	
 	Private Sub SSI_Simple_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
-		Dim Error_Renamed As Byte
-		Dim Status_Renamed As Byte
+		Dim ErrorCode As Byte
+		Dim Status As Byte
 		
 		' Clear all flags
 		m_GotValueEncoder1 = False
@@ -405,24 +405,24 @@ Friend Class SSI_Simple
 		
 		' Init SSI-card
 		
-		Error_Renamed = Hardware.SSIInit()
+		ErrorCode = Hardware.SSIInit()
 		' Set before the check and cleared on failure; with m_Init False, UpdateDialog shows "Init
 		' failed!" and disables ButtonConfig.
 		m_Init = True
 		
-		If Error_Renamed <> 0 Then
-			ShowError(Error_Renamed)
+		If ErrorCode <> 0 Then
+			ShowError(ErrorCode)
 			m_Init = False
 		Else
 			
 			' Get initial status - encoder 1
-			Error_Renamed = Hardware.SSIGetStatus(1, Status_Renamed)
-			If Error_Renamed <> 0 Then
-				ShowError(Error_Renamed)
+			ErrorCode = Hardware.SSIGetStatus(1, Status)
+			If ErrorCode <> 0 Then
+				ShowError(ErrorCode)
 			Else
 				' Same inversion as in ButtonConfig_Click, so the first update configures each
 				' present encoder or marks each absent one.
-				If (Status_Renamed And 1) <> 0 Then
+				If (Status And 1) <> 0 Then
 					m_PresentOld1 = False
 				Else
 					m_PresentOld1 = True
@@ -430,11 +430,11 @@ Friend Class SSI_Simple
 			End If
 			
 			' encoder 2
-			Error_Renamed = Hardware.SSIGetStatus(2, Status_Renamed)
-			If Error_Renamed <> 0 Then
-				ShowError(Error_Renamed)
+			ErrorCode = Hardware.SSIGetStatus(2, Status)
+			If ErrorCode <> 0 Then
+				ShowError(ErrorCode)
 			Else
-				If (Status_Renamed And 1) <> 0 Then
+				If (Status And 1) <> 0 Then
 					m_PresentOld2 = False
 				Else
 					m_PresentOld2 = True
@@ -442,9 +442,9 @@ Friend Class SSI_Simple
 			End If
 			
 			' Start multi-encoder thread
-			Error_Renamed = Hardware.SSIStart(3)
-			If Error_Renamed <> 0 And Error_Renamed <> 11 Then
-				ShowError(Error_Renamed)
+			ErrorCode = Hardware.SSIStart(3)
+			If ErrorCode <> 0 And ErrorCode <> 11 Then
+				ShowError(ErrorCode)
 			End If
 		End If
 		
@@ -454,7 +454,7 @@ Friend Class SSI_Simple
 	End Sub
 	
 	Private Sub SSI_Simple_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
-		Dim Error_Renamed As Byte
+		Dim ErrorCode As Byte
 		
 		Timer1.Enabled = False
 		
@@ -462,9 +462,9 @@ Friend Class SSI_Simple
 			
 			' Return codes are ignored here, because the form is already closing and a message box
 			' would have nothing left to report to.
-			Error_Renamed = Hardware.SSIStop(3)
+			ErrorCode = Hardware.SSIStop(3)
 			
-			Error_Renamed = Hardware.SSIDeInit()
+			ErrorCode = Hardware.SSIDeInit()
 		End If
 	End Sub
 	
