@@ -113,49 +113,47 @@ Friend Class SSI_Simple
 	''' Codes with no case here (0 and anything above 20) show nothing.
 	''' </summary>
 	Private Sub ShowError(ByRef ErrorCode As Byte)
-		Dim z As Object
-		
 		Select Case ErrorCode
 			Case 1
-				z = MsgBox("Driver already open!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+				MsgBox("Driver already open!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
 			Case 2
-				z = MsgBox("Driver not open!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+				MsgBox("Driver not open!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
 			Case 3
-				z = MsgBox("No SSI-card found!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+				MsgBox("No SSI-card found!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
 			Case 4
-				z = MsgBox("Wrong address!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+				MsgBox("Wrong address!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
 			Case 5
-				z = MsgBox("Missing Value!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+				MsgBox("Missing Value!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
 			Case 6
-				z = MsgBox("Wrong mode!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+				MsgBox("Wrong mode!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
 			Case 7
-				z = MsgBox("Driver not found!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+				MsgBox("Driver not found!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
 			Case 8
-				z = MsgBox("Internal error!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+				MsgBox("Internal error!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
 			Case 9
-				z = MsgBox("Function disabled!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+				MsgBox("Function disabled!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
 			Case 10
-				z = MsgBox("Wrong value!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+				MsgBox("Wrong value!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
 			Case 11
-				z = MsgBox("Device always running!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+				MsgBox("Device always running!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
 			Case 12
-				z = MsgBox("Device not running!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+				MsgBox("Device not running!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
 			Case 13
-				z = MsgBox("Encoder not present!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+				MsgBox("Encoder not present!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
 			Case 14
-				z = MsgBox("Function not supported for this type of encoder!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+				MsgBox("Function not supported for this type of encoder!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
 			Case 15
-				z = MsgBox("No encoder!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+				MsgBox("No encoder!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
 			Case 16
-				z = MsgBox("Too many encoders used for this function!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+				MsgBox("Too many encoders used for this function!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
 			Case 17
-				z = MsgBox("Function terminates with timeout!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+				MsgBox("Function terminates with timeout!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
 			Case 18
-				z = MsgBox("Function failed!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+				MsgBox("Function failed!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
 			Case 19
-				z = MsgBox("Function impossible!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+				MsgBox("Function impossible!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
 			Case 20
-				z = MsgBox("Value not possible!", CType(MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, MsgBoxStyle), "Error")
+				MsgBox("Value not possible!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
 		End Select
 	End Sub
 	
@@ -166,7 +164,6 @@ Friend Class SSI_Simple
 		Dim Entries As Integer
 		Dim Status As Byte
 		Dim ErrorCode As Byte
-		Dim z As String
 		Dim EncoderType As Short
 		
 		' MsgBox runs its own message loop, so Timer1 keeps ticking while an error box is open;
@@ -245,12 +242,10 @@ Friend Class SSI_Simple
 								If m_ResolutionEncoder1.MT = 0 Then
 									EditMt1.Text = ""
 								Else
-									z = Str(m_ActualValueEncoder1.MT)
-									EditMt1.Text = z
+									EditMt1.Text = Str(m_ActualValueEncoder1.MT)
 								End If
 								
-								z = Str(m_ActualValueEncoder1.ST)
-								EditSt1.Text = z
+								EditSt1.Text = Str(m_ActualValueEncoder1.ST)
 							End If
 						End If
 					Else
@@ -342,12 +337,10 @@ Friend Class SSI_Simple
 								If m_ResolutionEncoder2.MT = 0 Then
 									EditMt2.Text = ""
 								Else
-									z = Str(m_ActualValueEncoder2.MT)
-									EditMt2.Text = z
+									EditMt2.Text = Str(m_ActualValueEncoder2.MT)
 								End If
 								
-								z = Str(m_ActualValueEncoder2.ST)
-								EditSt2.Text = z
+								EditSt2.Text = Str(m_ActualValueEncoder2.ST)
 							End If
 						End If
 					Else
