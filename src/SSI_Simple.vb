@@ -66,7 +66,7 @@ Friend Class SSI_Simple
 				' UpdateDialog always sees a change: a present encoder takes the new-connection
 				' path and is configured, and an absent one takes the removal path and shows "No
 				' encoder!".
-				If (Status And 1) <> 0 Then
+				If (Status And Hardware.PRESENT) <> 0 Then
 					m_PresentOld1 = False
 				Else
 					m_PresentOld1 = True
@@ -77,17 +77,17 @@ Friend Class SSI_Simple
 			If ErrorCode <> 0 Then
 				ShowError(ErrorCode)
 			Else
-				If (Status And 1) <> 0 Then
+				If (Status And Hardware.PRESENT) <> 0 Then
 					m_PresentOld2 = False
 				Else
 					m_PresentOld2 = True
 				End If
 			End If
 			
-			ErrorCode = Hardware.SSIStart(3)
+			ErrorCode = Hardware.SSIStart(Hardware.EncoderNr1 Or Hardware.EncoderNr2)
 			' Code 11 ("Device always running!") only means the reading was already started, so it
 			' is not reported.
-			If ErrorCode <> 0 And ErrorCode <> 11 Then
+			If ErrorCode <> 0 And ErrorCode <> Hardware.SSI_ERR_DEVICERUNNING Then
 				ShowError(ErrorCode)
 			End If
 			
@@ -114,45 +114,45 @@ Friend Class SSI_Simple
 	''' </summary>
 	Private Sub ShowError(ByRef ErrorCode As Byte)
 		Select Case ErrorCode
-			Case 1
+			Case Hardware.SSI_ERR_ALREADYOPEN
 				MsgBox("Driver already open!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
-			Case 2
+			Case Hardware.SSI_ERR_NOTOPEN
 				MsgBox("Driver not open!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
-			Case 3
+			Case Hardware.SSI_ERR_NOCARD
 				MsgBox("No SSI-card found!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
-			Case 4
+			Case Hardware.SSI_ERR_NOADDRESS
 				MsgBox("Wrong address!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
-			Case 5
+			Case Hardware.SSI_ERR_NOVALUE
 				MsgBox("Missing Value!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
-			Case 6
+			Case Hardware.SSI_ERR_WRONGMODE
 				MsgBox("Wrong mode!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
-			Case 7
+			Case Hardware.SSI_ERR_DRIVERNOTFOUND
 				MsgBox("Driver not found!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
-			Case 8
+			Case Hardware.SSI_ERR_INTERNALERROR
 				MsgBox("Internal error!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
-			Case 9
+			Case Hardware.SSI_ERR_FUNCDISABLED
 				MsgBox("Function disabled!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
-			Case 10
+			Case Hardware.SSI_ERR_WRONGVALUE
 				MsgBox("Wrong value!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
-			Case 11
+			Case Hardware.SSI_ERR_DEVICERUNNING
 				MsgBox("Device always running!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
-			Case 12
+			Case Hardware.SSI_ERR_DEVICESTOPPED
 				MsgBox("Device not running!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
-			Case 13
+			Case Hardware.SSI_ERR_NOTPRESENT
 				MsgBox("Encoder not present!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
-			Case 14
+			Case Hardware.SSI_ERR_NOTSUPPORTED
 				MsgBox("Function not supported for this type of encoder!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
-			Case 15
+			Case Hardware.SSI_ERR_NOENCODER
 				MsgBox("No encoder!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
-			Case 16
+			Case Hardware.SSI_ERR_TOMANY
 				MsgBox("Too many encoders used for this function!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
-			Case 17
+			Case Hardware.SSI_ERR_TIMEOUT
 				MsgBox("Function terminates with timeout!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
-			Case 18
+			Case Hardware.SSI_ERR_FUNCTIONFAIL
 				MsgBox("Function failed!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
-			Case 19
+			Case Hardware.SSI_ERR_IMPOSSIBLE
 				MsgBox("Function impossible!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
-			Case 20
+			Case Hardware.SSI_ERR_NOTPOSSIBLE
 				MsgBox("Value not possible!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, "Error")
 		End Select
 	End Sub
@@ -181,7 +181,7 @@ Friend Class SSI_Simple
 				If ErrorCode <> 0 Then
 					ShowError(ErrorCode)
 				Else
-					If (Status And 1) <> 0 Then
+					If (Status And Hardware.PRESENT) <> 0 Then
 						m_Present1 = True
 					Else
 						m_Present1 = False
@@ -198,7 +198,7 @@ Friend Class SSI_Simple
 						
 						ErrorCode = Hardware.SSIGetEncoderType(1, EncoderType)
 						' Code 15 (no encoder type set yet) still goes on to auto-configuration.
-						If ErrorCode <> 0 And ErrorCode <> 15 Then
+						If ErrorCode <> 0 And ErrorCode <> Hardware.SSI_ERR_NOENCODER Then
 							ShowError(ErrorCode)
 						Else
 							' Configure parameters and reset if
@@ -218,7 +218,7 @@ Friend Class SSI_Simple
 							End If
 							
 							ErrorCode = Hardware.SSIStart(1)
-							If ErrorCode <> 0 And ErrorCode <> 11 Then
+							If ErrorCode <> 0 And ErrorCode <> Hardware.SSI_ERR_DEVICERUNNING Then
 								ShowError(ErrorCode)
 							End If
 						End If
@@ -257,7 +257,7 @@ Friend Class SSI_Simple
 								ShowError(ErrorCode)
 							End If
 							
-							ErrorCode = Hardware.SSISetEncoderType(1, 0)
+							ErrorCode = Hardware.SSISetEncoderType(1, Hardware.NO_ENCODER)
 							If ErrorCode <> 0 Then
 								ShowError(ErrorCode)
 							End If
@@ -279,7 +279,7 @@ Friend Class SSI_Simple
 				If ErrorCode <> 0 Then
 					ShowError(ErrorCode)
 				Else
-					If (Status And 1) <> 0 Then
+					If (Status And Hardware.PRESENT) <> 0 Then
 						m_Present2 = True
 					Else
 						m_Present2 = False
@@ -295,7 +295,7 @@ Friend Class SSI_Simple
 						
 						
 						ErrorCode = Hardware.SSIGetEncoderType(2, EncoderType)
-						If ErrorCode <> 0 And ErrorCode <> 15 Then
+						If ErrorCode <> 0 And ErrorCode <> Hardware.SSI_ERR_NOENCODER Then
 							ShowError(ErrorCode)
 						Else
 							' Configure parameters and reset if
@@ -315,7 +315,7 @@ Friend Class SSI_Simple
 							End If
 							
 							ErrorCode = Hardware.SSIStart(2)
-							If ErrorCode <> 0 And ErrorCode <> 11 Then
+							If ErrorCode <> 0 And ErrorCode <> Hardware.SSI_ERR_DEVICERUNNING Then
 								ShowError(ErrorCode)
 							End If
 						End If
@@ -352,7 +352,7 @@ Friend Class SSI_Simple
 								ShowError(ErrorCode)
 							End If
 							
-							ErrorCode = Hardware.SSISetEncoderType(2, 0)
+							ErrorCode = Hardware.SSISetEncoderType(2, Hardware.NO_ENCODER)
 							If ErrorCode <> 0 Then
 								ShowError(ErrorCode)
 							End If
@@ -415,7 +415,7 @@ Friend Class SSI_Simple
 			Else
 				' Same inversion as in ButtonConfig_Click, so the first update configures each
 				' present encoder or marks each absent one.
-				If (Status And 1) <> 0 Then
+				If (Status And Hardware.PRESENT) <> 0 Then
 					m_PresentOld1 = False
 				Else
 					m_PresentOld1 = True
@@ -427,7 +427,7 @@ Friend Class SSI_Simple
 			If ErrorCode <> 0 Then
 				ShowError(ErrorCode)
 			Else
-				If (Status And 1) <> 0 Then
+				If (Status And Hardware.PRESENT) <> 0 Then
 					m_PresentOld2 = False
 				Else
 					m_PresentOld2 = True
@@ -435,8 +435,8 @@ Friend Class SSI_Simple
 			End If
 			
 			' Start multi-encoder thread
-			ErrorCode = Hardware.SSIStart(3)
-			If ErrorCode <> 0 And ErrorCode <> 11 Then
+			ErrorCode = Hardware.SSIStart(Hardware.EncoderNr1 Or Hardware.EncoderNr2)
+			If ErrorCode <> 0 And ErrorCode <> Hardware.SSI_ERR_DEVICERUNNING Then
 				ShowError(ErrorCode)
 			End If
 		End If
@@ -455,7 +455,7 @@ Friend Class SSI_Simple
 			
 			' Return codes are ignored here, because the form is already closing and a message box
 			' would have nothing left to report to.
-			ErrorCode = Hardware.SSIStop(3)
+			ErrorCode = Hardware.SSIStop(Hardware.EncoderNr1 Or Hardware.EncoderNr2)
 			
 			ErrorCode = Hardware.SSIDeInit()
 		End If
