@@ -17,12 +17,12 @@ Module Hardware
 	'==================================================================================================
 	'                                        Encoder numbers
 	'==================================================================================================
-	Public Const EncoderNr1 As Short = &H1S
 	''' <summary>
 	''' Each encoder is one bit, so several are combined with Or into the flags taken by the start,
 	''' stop, latch and configure calls. Or keeps a repeated encoder harmless, while adding the same
 	''' one twice carries into the next encoder's bit, e.g. EncoderNr1 + EncoderNr1 = EncoderNr2.
 	''' </summary>
+	Public Const EncoderNr1 As Short = &H1S
 	Public Const EncoderNr2 As Short = &H2S
 	Public Const EncoderNr3 As Short = &H4S
 	Public Const EncoderNr4 As Short = &H8S
@@ -55,11 +55,11 @@ Module Hardware
 	'==================================================================================================
 	'                                   Status bits  for encoders
 	'==================================================================================================
-	Public Const PRESENT As Byte = &H1
 	''' <summary>
 	''' The status byte is a set of bits, so each state is tested with And, e.g. (Status And ZEROED)
 	''' &lt;&gt; 0, and one byte can carry several states at once.
 	''' </summary>
+	Public Const PRESENT As Byte = &H1
 	Public Const STARTED As Byte = &H2
 	Public Const STOPPED As Byte = &H4
 	Public Const SSIVALUES As Byte = &H20
@@ -75,12 +75,12 @@ Module Hardware
 	'==================================================================================================
 	'                                       Timer definitions
 	'==================================================================================================
-	Public Const MFTIME2US As Byte = &H82
 	''' <summary>
 	''' Each value is &amp;H80 plus the time in microseconds, e.g. 2 us is &amp;H82 (128 + 2) and 63
 	''' us is &amp;HBF (128 + 63). The low six bits hold the time, so 63 us is the largest that
 	''' fits.
 	''' </summary>
+	Public Const MFTIME2US As Byte = &H82
 	Public Const MFTIME3US As Byte = &H83
 	Public Const MFTIME4US As Byte = &H84
 	Public Const MFTIME5US As Byte = &H85
@@ -160,11 +160,11 @@ Module Hardware
 	'==================================================================================================
 	'                                    SSI CLOCK definitions
 	'==================================================================================================
-	Public Const SSICLK050K As Byte = &H64
 	''' <summary>
 	''' Each value is 5 MHz divided by the named rate, e.g. 50 kHz is &amp;H64 (100), 500 kHz is
 	''' &amp;HA (10) and 2.5 MHz is 2. A larger value gives a slower clock.
 	''' </summary>
+	Public Const SSICLK050K As Byte = &H64
 	Public Const SSICLK100K As Byte = &H32
 	Public Const SSICLK200K As Byte = &H19
 	Public Const SSICLK500K As Byte = &HA
@@ -175,11 +175,11 @@ Module Hardware
 	'==================================================================================================
 	'                                        Error Codes
 	'==================================================================================================
-	Public Const SSI_ERR_OK As Byte = &H0
 	''' <summary>
 	''' The error codes are Byte like every function's return value, so a result compares with them
 	''' directly without conversion.
 	''' </summary>
+	Public Const SSI_ERR_OK As Byte = &H0
 	Public Const SSI_ERR_ALREADYOPEN As Byte = &H1
 	Public Const SSI_ERR_NOTOPEN As Byte = &H2
 	Public Const SSI_ERR_NOCARD As Byte = &H3
@@ -204,11 +204,11 @@ Module Hardware
 	'==================================================================================================
 	'                                       Base structure
 	'==================================================================================================
+	''' <summary>
+	''' Sequential layout keeps MT before ST as two 4-byte Integers, matching what the driver
+	''' fills in. Reordering or retyping the fields changes what is read back.
+	''' </summary>
 	<StructLayout(LayoutKind.Sequential)> Public Structure SSIValue
-		''' <summary>
-		''' Sequential layout keeps MT before ST as two 4-byte Integers, matching what the driver
-		''' fills in. Reordering or retyping the fields changes what is read back.
-		''' </summary>
 		Public MT As Integer
 		Public ST As Integer
 	End Structure
